@@ -1,0 +1,20 @@
+Option Strict On
+Option Explicit On
+
+
+Namespace DataSubmissionSvc
+    
+    ''' <summary>
+    ''' ConfigurationName must match the endpoint contract named in the app config.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0"),  _
+     System.ServiceModel.ServiceContractAttribute(ConfigurationName:="DataSubmissionSvc.IDataSubmission")>  _
+    Public Interface IDataSubmission
+        
+        ''' <summary>
+        ''' Action and ReplyAction must match the service's SOAP actions exactly, or the call fails.
+        ''' </summary>
+        <System.ServiceModel.OperationContractAttribute(Action:="http://tempuri.org/IDataSubmission/GetSchemaRevision", ReplyAction:="http://tempuri.org/IDataSubmission/GetSchemaRevisionResponse")>  _
+        Function GetSchemaRevision() As Integer
+    End Interface
+End Namespace
