@@ -25,6 +25,12 @@ Public Class XMLValidate
         ''' 0.
         ''' </summary>
         Public Property schemaRevision As Integer = 0
+
+        ''' <summary>
+        ''' The site's base address; the connection check, the service and the schema downloads
+        ''' are all under it.
+        ''' </summary>
+        Public Property siteAddress As String = "https://oascahps.org"
     End Class
 
     Private appSettings As JsonSettings = JsonAppSettings(Of JsonSettings).Load()
@@ -98,7 +104,7 @@ Public Class XMLValidate
 
         If IsConnected() Then
             Dim iCurrentVer As Integer = appSettings.schemaRevision
-            Dim uriAddress As New Uri("https://oascahps.org/desktopmodules/rti_modules/data_submission/services/datasubmission.svc")
+            Dim uriAddress As New Uri(appSettings.siteAddress & "/desktopmodules/rti_modules/data_submission/services/datasubmission.svc")
             Dim webFactory As New WebChannelFactory(Of IDataSubmissionChannel)(uriAddress)
             Dim webBinding As WebHttpBinding = CType(webFactory.Endpoint.Binding, WebHttpBinding)
 
@@ -130,7 +136,7 @@ Public Class XMLValidate
                 Try
                     For Each item As String In cmbXsd.Items
                         client = New WebClient()
-                        client.DownloadFile("https://oascahps.org/DesktopModules/RTI_Modules/Data_Submission/schema/" & item, Path.Combine(sAppPath, item))
+                        client.DownloadFile(appSettings.siteAddress & "/DesktopModules/RTI_Modules/Data_Submission/schema/" & item, Path.Combine(sAppPath, item))
 
                         AddResults("Schema file " & item & " updated to revision " & result.ToString & ".")
                     Next
@@ -348,9 +354,8 @@ Public Class XMLValidate
     End Sub
 
     Private Sub btnSaveLog_Click(sender As Object, e As EventArgs) Handles btnSaveLog.Click
-        ' "hh" is a 12-hour hour, so saves at 9:05 and 21:05 on one day get the same name. With
-        ' append False, the later save replaces the earlier one.
-        Dim sFile As String = Path.Combine(sAppPath, "XmlValLog_" & Date.Now.ToString("yyyyMMdd_hhmm") & ".txt")
+        ' With append False, a save in the same minute replaces the earlier one.
+        Dim sFile As String = Path.Combine(sAppPath, "XmlValLog_" & Date.Now.ToString("yyyyMMdd_HHmm") & ".txt")
 
         Try
             My.Computer.FileSystem.WriteAllText(sFile, txtResults.Text, False)
@@ -365,7 +370,7 @@ Public Class XMLValidate
         Dim response As HttpWebResponse = Nothing
 
         Try
-            request = DirectCast(WebRequest.Create("https://oascahps.org"), HttpWebRequest)
+            request = DirectCast(WebRequest.Create(appSettings.siteAddress), HttpWebRequest)
             request.Timeout = 10000
 
             response = DirectCast(request.GetResponse(), HttpWebResponse)

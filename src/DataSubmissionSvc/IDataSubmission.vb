@@ -17,4 +17,12 @@ Namespace DataSubmissionSvc
         <System.ServiceModel.OperationContractAttribute(Action:="http://tempuri.org/IDataSubmission/GetSchemaRevision", ReplyAction:="http://tempuri.org/IDataSubmission/GetSchemaRevisionResponse")>  _
         Function GetSchemaRevision() As Integer
     End Interface
+    
+    ''' <summary>
+    ''' The channel type that WebChannelFactory creates: the contract joined with IClientChannel.
+    ''' </summary>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")>  _
+    Public Interface IDataSubmissionChannel
+        Inherits DataSubmissionSvc.IDataSubmission, System.ServiceModel.IClientChannel
+    End Interface
 End Namespace
