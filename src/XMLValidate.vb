@@ -46,6 +46,19 @@ Public Class XMLValidate
         frmHelp.ShowDialog()
     End Sub
 
+    ''' <summary>
+    ''' Raises HelpRequested for F1, which Mono's Windows Forms does not turn into a help request
+    ''' as Windows does.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If keyData = Keys.F1 Then
+            OnHelpRequested(New HelpEventArgs(MousePosition))
+            Return True
+        End If
+
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     Private Sub XMLValidate_Load(sender As Object, e As EventArgs) Handles Me.Load
         ' Index 1 is Data_Submission_Standard.xsd.
         cmbXsd.SelectedIndex = 1

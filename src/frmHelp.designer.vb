@@ -37,7 +37,7 @@ Partial Class frmHelp
         Me.txtHelp.ReadOnly = True
         Me.txtHelp.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
         Me.txtHelp.Size = New System.Drawing.Size(560, 300)
-        Me.txtHelp.TabIndex = 0
+        Me.txtHelp.TabIndex = 1
         Me.txtHelp.Text = "At start-up the tool checks the web site for newer schema files and downloads them; " & _
             "while it checks, the status bar shows ""Checking for schema updates"" and Validate stays disabled." & vbCrLf & vbCrLf & _
             "1. Choose the XSD validation file for the kind of submission: ZeroSampled, Standard or DSRS." & vbCrLf & _
@@ -54,7 +54,7 @@ Partial Class frmHelp
         Me.btnClose.Location = New System.Drawing.Point(472, 322)
         Me.btnClose.Name = "btnClose"
         Me.btnClose.Size = New System.Drawing.Size(100, 30)
-        Me.btnClose.TabIndex = 1
+        Me.btnClose.TabIndex = 0
         Me.btnClose.Text = "&Close"
         Me.btnClose.UseVisualStyleBackColor = True
         '

@@ -66,4 +66,102 @@ Public Class XMLValidateTests
                    End Sub)
     End Sub
 
+    <Fact>
+    Public Sub Validate_StandardFile_ShowsValidAndHeader()
+        OnUiThread(Sub()
+                       Dim sFile As String = WriteXml("standard.xml", Header("5", "<sampledpatients>250</sampledpatients>"))
+                       Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
+                           Dim sLines As String() = Validate(frm, 1, sFile)
+                           Assert.EndsWith(": Validating standard.xml", sLines(0))
+                           Assert.Equal("Message 1001: File Passed all XML Format checks.", sLines(1))
+                           Assert.Equal("Schema Validation: VALID", sLines(2))
+                           Assert.Equal("123456", Find(Of TextBox)(frm, "txtCCN").Text)
+                           Assert.Equal("5", Find(Of TextBox)(frm, "txtSampleMonth").Text)
+                           Assert.Equal("2026", Find(Of TextBox)(frm, "txtSampleYear").Text)
+                           Assert.Equal("250", Find(Of TextBox)(frm, "txtNumberSampled").Text)
+                           Assert.False(Find(Of CheckBox)(frm, "chkDSRS").Checked)
+                           Assert.True(Find(Of Button)(frm, "btnSaveLog").Enabled)
+                           frm.Close()
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Validate_DsrsFile_SumsTheStrata()
+        OnUiThread(Sub()
+                       Dim sFile As String = WriteXml("dsrs.xml", Header("12", "<dsrsstrata><sampledpatients>120</sampledpatients></dsrsstrata>" &
+                                                                               "<dsrsstrata><sampledpatients>35</sampledpatients></dsrsstrata>"))
+                       Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
+                           Assert.Equal("Schema Validation: VALID", Validate(frm, 2, sFile)(2))
+                           Assert.True(Find(Of CheckBox)(frm, "chkDSRS").Checked)
+                           Assert.Equal("155", Find(Of TextBox)(frm, "txtNumberSampled").Text)
+                           frm.Close()
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Validate_ErrorPaths()
+        OnUiThread(Sub()
+                       Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
+                           ' A month outside 1 to 12 breaks the schema.
+                           Dim sLines As String() = Validate(frm, 1, WriteXml("month13.xml", Header("13", "<sampledpatients>1</sampledpatients>")))
+                           Assert.StartsWith("Schema Validation: INVALID.", sLines(2))
+                           Assert.Equal("", sLines(3))
+                           Assert.Matches("^Line: 3 - Position: \d+ - ", sLines(4))
+
+                           ' A file that is not well formed is not checked against the schema.
+                           sLines = Validate(frm, 1, WriteXml("broken.xml", "<monthlydata xmlns=""http://oascahps.org"">" & vbCrLf & "<header>"))
+                           Assert.StartsWith("Error 1002: ", sLines(1))
+                           Assert.Equal("Schema Validation: NOT CHECKED due to XML failing Well Formed test.", sLines(2))
+                           Assert.Matches("^Line: 2 - Position: \d+ - ", sLines(4))
+
+                           sLines = Validate(frm, 1, WriteXml("nonamespace.xml", "<monthlydata><header /></monthlydata>"))
+                           Assert.Contains("Namespace 'http://oascahps.org' not found in XML file - unable to validate file.", sLines)
+
+                           ' An empty path only shows a message.
+                           Dim lstDialog As List(Of String) = OnNextDialog(frm)
+                           Assert.Empty(Validate(frm, 1, ""))
+                           Assert.Equal({"Validate XML", "Please select a file to validate."}, lstDialog)
+                           frm.Close()
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SaveLog_WritesResultsToDatedFile()
+        OnUiThread(Sub()
+                       Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
+                           Validate(frm, 1, WriteXml("save.xml", Header("5", "<sampledpatients>250</sampledpatients>")))
+                           Dim sBefore As String = Path.Combine(sAppPath, "XmlValLog_" & Date.Now.ToString("yyyyMMdd_HHmm") & ".txt")
+                           Dim lstDialog As List(Of String) = OnNextDialog(frm)
+                           Find(Of Button)(frm, "btnSaveLog").PerformClick()
+                           Dim sAfter As String = Path.Combine(sAppPath, "XmlValLog_" & Date.Now.ToString("yyyyMMdd_HHmm") & ".txt")
+                           Dim sFile As String = lstDialog(1).Substring("File saved as ".Length)
+                           Assert.Contains(sFile, {sBefore, sAfter})
+                           Assert.Equal(Find(Of TextBox)(frm, "txtResults").Text, File.ReadAllText(sFile))
+                           frm.Close()
+                       End Using
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub F1_OpensHelp()
+        OnUiThread(Sub()
+                       Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
+                           Dim sHelp As String = ""
+                           Dim lstDialog As List(Of String) = OnNextDialog(frm, Sub(dlg)
+                                                                                    sHelp = dlg.Controls.Find("txtHelp", True)(0).Text
+                                                                                    CType(dlg.Controls.Find("btnClose", True)(0), Button).PerformClick()
+                                                                                End Sub)
+                           ' The key-down message as the message loop hands it to the focused box.
+                           Dim txtXml As TextBox = Find(Of TextBox)(frm, "txtXml")
+                           txtXml.PreProcessMessage(Message.Create(txtXml.Handle, &H100, New IntPtr(Keys.F1), IntPtr.Zero))
+                           WaitFor(Function() lstDialog.Count > 0)
+                           Assert.Equal("Help", lstDialog(0))
+                           Assert.Contains("Validate", sHelp)
+                           frm.Close()
+                       End Using
+                   End Sub)
+    End Sub
 End Class
