@@ -81,12 +81,12 @@ Public Module FormDriver
     ''' Starts a timer that hands the next window the code opens to act, then closes it; the list
     ''' gets its caption and, for a message box, its text.
     ''' </summary>
-    Public Function OnNextDialog(ByVal frmMain As Form, Optional ByVal act As Action(Of Form) = Nothing) As List(Of String)
+    Public Function OnNextDialog(Optional ByVal act As Action(Of Form) = Nothing) As List(Of String)
         Dim lstSeen As New List(Of String)
         Dim tmr As New System.Windows.Forms.Timer With {.Interval = 300}
         AddHandler tmr.Tick, Sub()
                                  For Each frm As Form In Application.OpenForms
-                                     If frm IsNot frmMain AndAlso frm.Visible Then
+                                     If Not TypeOf frm Is XMLValidate AndAlso frm.Visible Then
                                          tmr.Stop()
                                          lstSeen.Add(frm.Text)
                                          Dim fldText As FieldInfo = frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)

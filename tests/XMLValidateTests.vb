@@ -51,7 +51,7 @@ Public Class XMLValidateTests
         OnUiThread(Sub()
                        Dim sFile As String = WriteXml("browse.xml", Header("1", "<sampledpatients>1</sampledpatients>"))
                        Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
-                           OnNextDialog(frm, Sub(dlg)
+                           OnNextDialog(Sub(dlg)
                                                  For Each ctl As Control In dlg.Controls
                                                      If TypeOf ctl Is ComboBox AndAlso ctl.Text = "" Then ctl.Text = sFile
                                                  Next
@@ -120,7 +120,7 @@ Public Class XMLValidateTests
                            Assert.Contains("Namespace 'http://oascahps.org' not found in XML file - unable to validate file.", sLines)
 
                            ' An empty path only shows a message.
-                           Dim lstDialog As List(Of String) = OnNextDialog(frm)
+                           Dim lstDialog As List(Of String) = OnNextDialog()
                            Assert.Empty(Validate(frm, 1, ""))
                            Assert.Equal({"Validate XML", "Please select a file to validate."}, lstDialog)
                            frm.Close()
@@ -134,7 +134,7 @@ Public Class XMLValidateTests
                        Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
                            Validate(frm, 1, WriteXml("save.xml", Header("5", "<sampledpatients>250</sampledpatients>")))
                            Dim sBefore As String = Path.Combine(sAppPath, "XmlValLog_" & Date.Now.ToString("yyyyMMdd_HHmm") & ".txt")
-                           Dim lstDialog As List(Of String) = OnNextDialog(frm)
+                           Dim lstDialog As List(Of String) = OnNextDialog()
                            Find(Of Button)(frm, "btnSaveLog").PerformClick()
                            Dim sAfter As String = Path.Combine(sAppPath, "XmlValLog_" & Date.Now.ToString("yyyyMMdd_HHmm") & ".txt")
                            Dim sFile As String = lstDialog(1).Substring("File saved as ".Length)
@@ -150,7 +150,7 @@ Public Class XMLValidateTests
         OnUiThread(Sub()
                        Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
                            Dim sHelp As String = ""
-                           Dim lstDialog As List(Of String) = OnNextDialog(frm, Sub(dlg)
+                           Dim lstDialog As List(Of String) = OnNextDialog(Sub(dlg)
                                                                                     sHelp = dlg.Controls.Find("txtHelp", True)(0).Text
                                                                                     CType(dlg.Controls.Find("btnClose", True)(0), Button).PerformClick()
                                                                                 End Sub)
