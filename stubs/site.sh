@@ -10,7 +10,8 @@ port=$1 revision=$2 folder=$3
 shift 3
 mkdir -p "$here/cert" "$folder"
 if [ ! -f "$here/cert/cert.pem" ]; then
-  openssl req -x509 -newkey rsa:2048 -nodes -days 365 -subj /CN=localhost -addext subjectAltName=DNS:localhost \
+  # A subject of its own, as Mono's store files a certificate under its subject's hash.
+  openssl req -x509 -newkey rsa:2048 -nodes -days 365 -subj "/CN=localhost/OU=stand-in $(date +%s%N)" -addext subjectAltName=DNS:localhost \
     -keyout "$here/cert/key.pem" -out "$here/cert/cert.pem" 2>/dev/null
 fi
 cert-sync --quiet --user "$here/cert/cert.pem"
