@@ -52,13 +52,13 @@ Public Class XMLValidateTests
                        Dim sFile As String = WriteXml("browse.xml", Header("1", "<sampledpatients>1</sampledpatients>"))
                        Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
                            OnNextDialog(Sub(dlg)
-                                                 For Each ctl As Control In dlg.Controls
-                                                     If TypeOf ctl Is ComboBox AndAlso ctl.Text = "" Then ctl.Text = sFile
-                                                 Next
-                                                 For Each ctl As Control In dlg.Controls
-                                                     If ctl.Text = "Open" Then CType(ctl, Button).PerformClick()
-                                                 Next
-                                             End Sub)
+                                            For Each ctl As Control In dlg.Controls
+                                                If TypeOf ctl Is ComboBox AndAlso ctl.Text = "" Then ctl.Text = sFile
+                                            Next
+                                            For Each ctl As Control In dlg.Controls
+                                                If ctl.Text = "Open" Then CType(ctl, Button).PerformClick()
+                                            Next
+                                        End Sub)
                            Find(Of Button)(frm, "btnBrowseXml").PerformClick()
                            Assert.Equal(sFile, Find(Of TextBox)(frm, "txtXml").Text)
                            frm.Close()
@@ -151,9 +151,9 @@ Public Class XMLValidateTests
                        Using frm As XMLValidate = StartForm(OFFLINE_SITE, 0)
                            Dim sHelp As String = ""
                            Dim lstDialog As List(Of String) = OnNextDialog(Sub(dlg)
-                                                                                    sHelp = dlg.Controls.Find("txtHelp", True)(0).Text
-                                                                                    CType(dlg.Controls.Find("btnClose", True)(0), Button).PerformClick()
-                                                                                End Sub)
+                                                                               sHelp = dlg.Controls.Find("txtHelp", True)(0).Text
+                                                                               CType(dlg.Controls.Find("btnClose", True)(0), Button).PerformClick()
+                                                                           End Sub)
                            ' The key-down message as the message loop hands it to the focused box.
                            Dim txtXml As TextBox = Find(Of TextBox)(frm, "txtXml")
                            txtXml.PreProcessMessage(Message.Create(txtXml.Handle, &H100, New IntPtr(Keys.F1), IntPtr.Zero))
