@@ -84,8 +84,14 @@ Public Class XMLValidate
         pbStatus.MarqueeAnimationSpeed = 0
         pbStatus.Visible = False
         lblStatus.Text = ""
-        ' Validate stays disabled until schema files have been extracted or updated.
-        btnValidate.Enabled = True
+        ' Validate stays disabled until schema files have been extracted or updated, and stays so
+        ' when the worker failed.
+        btnValidate.Enabled = e.Error Is Nothing
+
+        If Not e.Error Is Nothing Then
+            bStartupError = True
+            AddResults("PrepareSchema: " & e.Error.Message)
+        End If
 
         If bStartupError Then
             MsgBox("Error(s) occurred checking for schema updates. Please check the log for details.", MsgBoxStyle.Exclamation, Application.ProductName)
@@ -100,7 +106,7 @@ Public Class XMLValidate
         For Each item As String In cmbXsd.Items
             If Not (File.Exists(Path.Combine(sAppPath, item))) Then
                 Dim reader As TextReader
-                Dim writer As TextWriter
+                Dim writer As TextWriter = Nothing
                 Dim resStream As Stream
 
                 ' Embedded resource names are the namespace, the file name and a trailing
@@ -108,10 +114,13 @@ Public Class XMLValidate
                 resStream = Assembly.GetExecutingAssembly().GetManifestResourceStream("OASCAHPS_XmlTester." & item & "_")
                 reader = New StreamReader(resStream)
 
-                writer = New StreamWriter(Path.Combine(sAppPath, item))
-                writer.Write(reader.ReadToEnd())
-                writer.Close()
-                reader.Close()
+                Try
+                    writer = New StreamWriter(Path.Combine(sAppPath, item))
+                    writer.Write(reader.ReadToEnd())
+                Finally
+                    If Not writer Is Nothing Then writer.Close()
+                    reader.Close()
+                End Try
             End If
         Next
 
@@ -147,8 +156,8 @@ Public Class XMLValidate
                 Dim client As WebClient = Nothing
 
                 Try
+                    client = New WebClient()
                     For Each item As String In cmbXsd.Items
-                        client = New WebClient()
                         client.DownloadFile(appSettings.siteAddress & "/DesktopModules/RTI_Modules/Data_Submission/schema/" & item, Path.Combine(sAppPath, item))
 
                         AddResults("Schema file " & item & " updated to revision " & result.ToString & ".")
@@ -293,6 +302,7 @@ Public Class XMLValidate
             Dim xsdSchema As XmlSchema = New XmlSchema()
 
             xsdSchema = XmlSchema.Read(xsdReader, AddressOf ReaderSettings_ValidationEventHandler)
+            xsdReader.Close()
 
             Dim readerSettings As New XmlReaderSettings()
 
@@ -395,6 +405,8 @@ Public Class XMLValidate
             Return False
         Catch ex As Exception
             Return False
+        Finally
+            If Not response Is Nothing Then response.Close()
         End Try
     End Function
 

@@ -43,6 +43,24 @@ Public Class XMLValidateTests
                            Assert.Equal("", Find(Of TextBox)(frm, "txtResults").Text)
                            frm.Close()
                        End Using
+
+                       ' A schema file that can't be written is reported, and Validate stays disabled.
+                       Dim sBlocked As String = Path.Combine(sAppPath, "Data_Submission_DSRS.xsd")
+                       File.Delete(sBlocked)
+                       Directory.CreateDirectory(sBlocked)
+                       Try
+                           Dim lstDialog As List(Of String) = OnNextDialog()
+                           Using frm As New XMLValidate()
+                               frm.Show()
+                               WaitFor(Function() lstDialog.Count > 0)
+                               Assert.Equal("Error(s) occurred checking for schema updates. Please check the log for details.", lstDialog(1))
+                               Assert.StartsWith("PrepareSchema: ", Find(Of TextBox)(frm, "txtResults").Text)
+                               Assert.False(Find(Of Button)(frm, "btnValidate").Enabled)
+                               frm.Close()
+                           End Using
+                       Finally
+                           Directory.Delete(sBlocked)
+                       End Try
                    End Sub)
     End Sub
 
