@@ -443,13 +443,13 @@ Public Class XMLValidate
         ''' Returns a default instance when the file is missing.
         ''' </summary>
         Public Shared Function Load(Optional ByVal fileName As String = DEFAULT_FILENAME) As T
-            Dim t1 As T = Activator.CreateInstance(Of T)()
+            Dim settings As New T()
 
             If File.Exists(fileName) Then
-                t1 = (New JavaScriptSerializer()).Deserialize(Of T)(File.ReadAllText(fileName))
+                settings = (New JavaScriptSerializer()).Deserialize(Of T)(File.ReadAllText(fileName))
             End If
 
-            Return t1
+            Return settings
         End Function
     End Class
 
