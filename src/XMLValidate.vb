@@ -261,8 +261,8 @@ Public Class XMLValidate
                         ' The XPath starts with //, so it searches the whole document, not just
                         ' this header, and matches only elements in the oascahps namespace.
                         ' Non-numeric counts are skipped; strata of 120 and 35 give 155.
-                        For Each sampledxmenode As XmlElement In headerelem.SelectNodes("//oas:dsrsstrata/oas:sampledpatients", xmlnsManager)
-                            If Integer.TryParse(sampledxmenode.InnerText, iNumber) Then
+                        For Each sampledelem As XmlElement In headerelem.SelectNodes("//oas:dsrsstrata/oas:sampledpatients", xmlnsManager)
+                            If Integer.TryParse(sampledelem.InnerText, iNumber) Then
                                 iSampled += iNumber
                             End If
                         Next
