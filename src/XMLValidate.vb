@@ -299,9 +299,7 @@ Public Class XMLValidate
             xmlFileReader.XmlResolver = Nothing
 
             Dim xsdReader As New StreamReader(sXsdFile)
-            Dim xsdSchema As XmlSchema = New XmlSchema()
-
-            xsdSchema = XmlSchema.Read(xsdReader, AddressOf ReaderSettings_ValidationEventHandler)
+            Dim xsdSchema As XmlSchema = XmlSchema.Read(xsdReader, AddressOf ReaderSettings_ValidationEventHandler)
             xsdReader.Close()
 
             Dim readerSettings As New XmlReaderSettings()
@@ -342,9 +340,6 @@ Public Class XMLValidate
                 lstResults.Insert(2, "Schema Validation: INVALID. Please review XML file specifications and upload again. Please see the schema validation errors below:")
                 lstResults.Insert(3, "")
             End If
-
-            xsdReader = Nothing
-            xsdSchema = Nothing
         Catch ex As UnauthorizedAccessException
             Throw
         Catch ex As XmlSchemaValidationException
